@@ -1,0 +1,71 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class StatisticForm
+    Inherits System.Windows.Forms.Form
+
+    'Form 重写 Dispose，以清理组件列表。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+    Friend WithEvents openBT As System.Windows.Forms.Button
+    Friend WithEvents cancelBT As System.Windows.Forms.Button
+    'Windows 窗体设计器所必需的
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents statisticList As System.Windows.Forms.ListBox
+
+    '注意: 以下过程是 Windows 窗体设计器所必需的
+    '可以使用 Windows 窗体设计器修改它。
+    '不要使用代码编辑器修改它。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(StatisticForm))
+        Me.statisticList = New System.Windows.Forms.ListBox()
+        Me.openBT = New System.Windows.Forms.Button()
+        Me.cancelBT = New System.Windows.Forms.Button()
+        Me.SuspendLayout()
+        '
+        'statisticList
+        '
+        Me.statisticList.ItemHeight = 12
+        Me.statisticList.Location = New System.Drawing.Point(8, 8)
+        Me.statisticList.Name = "statisticList"
+        Me.statisticList.Size = New System.Drawing.Size(200, 256)
+        Me.statisticList.TabIndex = 0
+        '
+        'openBT
+        '
+        Me.openBT.Location = New System.Drawing.Point(24, 272)
+        Me.openBT.Name = "openBT"
+        Me.openBT.TabIndex = 1
+        Me.openBT.Text = "打开"
+        '
+        'cancelBT
+        '
+        Me.cancelBT.Location = New System.Drawing.Point(120, 272)
+        Me.cancelBT.Name = "cancelBT"
+        Me.cancelBT.TabIndex = 2
+        Me.cancelBT.Text = "取消"
+        '
+        'StatisticForm
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(6, 14)
+        Me.ClientSize = New System.Drawing.Size(218, 311)
+        Me.Controls.Add(Me.cancelBT)
+        Me.Controls.Add(Me.openBT)
+        Me.Controls.Add(Me.statisticList)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Icon = CType(resources.GetObject("$this.Icon"),System.Drawing.Icon)
+        Me.MaximizeBox = false
+        Me.MinimizeBox = false
+        Me.Name = "StatisticForm"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "游览邮箱库"
+        Me.ResumeLayout(false)
+
+End Sub
+End Class
