@@ -6,6 +6,7 @@ Public Class StatisticMan
 		Dim Files() As IO.FileInfo = di.GetFiles ("*."& pro.recordSuff)
 		If Files Is Nothing Then Return New String(){}
 		If Files.Length = 0 Then Return New String(){}
+		Array.Sort(Files, Function(a, b) String.CompareOrdinal(a.Name, b.Name))
 		
 		Dim strss(Files.Length - 1) As String
 		For i As Integer = 0 To Files.Length - 1
@@ -19,6 +20,7 @@ Public Class StatisticMan
     Dim files() As IO.FileInfo = di.GetFiles("*" & "." & pro.recordSuff)
     If files Is Nothing Then Return New String(){}
     If files.Length = 0 Then Return New String(){}
+    Array.Sort(files, Function(a, b) String.CompareOrdinal(a.Name, b.Name))
     
 	Dim tempNames(files.Length - 1) As string
 	Dim tempfileName,n1,n2,n3 As String

@@ -66,6 +66,7 @@ Public Class UlabBar
         picBox.Refresh()
     End Sub
     Public Sub daySB_reDataChange(ByVal sender As dayStatisticBox)
+        drawBar(-3)
     End Sub
 
 End Class

@@ -69,5 +69,6 @@ Public Class VlabBar
         picBox.Refresh()
     End Sub
     Public Sub daySB_reDataChange(ByVal sender As dayStatisticBox)
+        drawBar(-9)
     End Sub
 End Class

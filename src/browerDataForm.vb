@@ -110,7 +110,7 @@ Public Class browerDataForm
             keyWord = viewHistory.pro.keyWord
         End If
         keyWord = """" & keyWord & """" & " """ & selectEmail.addr & """"
-        Dim url As String = "http://www.baidu.com/s?wd=" & strToURL(keyWord, "ut-8") & "&pn=0&ie=utf-8&usm=1"
+        Dim url As String = searchAddr & "s?wd=" & strToURL(keyWord, "utf-8") & "&pn=0&ie=utf-8&usm=1"
         System.Diagnostics.Process.Start(url)
     End Sub
     ''' <summary>

@@ -38,6 +38,10 @@ Module main
 
     Public Sub Main()
         Randomize()
+        ' The settings EMAILGO_WEBADDR and EMAILGO_SEARCHADDR point the website and the search engine
+        ' elsewhere, such as at the stand-in of stubs/.
+        If Environ("EMAILGO_WEBADDR") <> "" Then webAddr = Environ("EMAILGO_WEBADDR")
+        If Environ("EMAILGO_SEARCHADDR") <> "" Then searchAddr = Environ("EMAILGO_SEARCHADDR")
 
         myMainForm = New mainform()
         AddHandler myMainForm.Closing, AddressOf myMainForm_Closing

@@ -20,7 +20,7 @@ Module userPublic
             AddHandler .keepPasswdCB.CheckedChanged, AddressOf keepPasswdCB_CheckedChanged
         End With
 
-        myUserLogin = New userLogin(myPathMan.getExePath & "userLoginAttr")
+        myUserLogin = New userLogin(myPathMan.getExePath & "\userLoginAttr")
         AddHandler myUserLogin.loginChange, AddressOf myUserLogin_loginChange
         AddHandler myUserLogin.logoutChange, AddressOf myUserLogin_logoutChange
         AddHandler myUserLogin.loginErr, AddressOf myUserLogin_loginErr
