@@ -185,7 +185,7 @@ Public Class Pro
         Try
             For Each msg As String() In msgs
                 For Each m As Match In Regex.Matches(msg(1), _
-                        "[A-Za-z0-9._-]+@" & Regex.Escape(EMcom) & "(?![A-Za-z0-9-])", RegexOptions.IgnoreCase)
+                        "[A-Za-z0-9._-]+@" & Regex.Escape(EMcom) & "(?![A-Za-z0-9-]|\.[A-Za-z0-9])", RegexOptions.IgnoreCase)
                     found.Add(New email(msg(0), m.Value.ToLower()))
                 Next
             Next

@@ -190,7 +190,8 @@ Public Class viewHistory
         emailCount = bytesToInt_3B(emailCountByte)
         Dim buffer(emailCount - 1) As Byte
         Try
-            r.Read(buffer, 0, emailCount)
+            ' A group cut short by the end of the file ends the data.
+            If r.Read(buffer, 0, emailCount) < emailCount Then Return New Byte() {}
         Catch ex As Exception
             Return Nothing
         End Try
