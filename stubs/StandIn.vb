@@ -23,7 +23,7 @@ End Module
 Public Class StandInServer
     Public port As Integer
     Private listener As New Net.HttpListener
-    Private folder As String = IO.Path.GetDirectoryName(GetType(StandInServer).Assembly.Location)
+    Private folder As String = AppDomain.CurrentDomain.BaseDirectory
     Private paidUsers As New Dictionary(Of String, String)
     Private logins As New Dictionary(Of String, String)
     Private pages()() As String
