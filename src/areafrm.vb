@@ -82,7 +82,7 @@ Public Class areaMan
 	Function getAreaStrs(ByVal areaGrpIndexs() As Byte) As String()
 		Dim areaStrs(-1) As String
 		Dim areas() As String
-		Dim Index1, areaGrpIndex As Byte
+		Dim Index1 As Integer, areaGrpIndex As Byte
 		For Index1 = 0 To areaGrpIndexs.Length - 1
 			areaGrpIndex = areaGrpIndexs(Index1)
 			areas = areaGrps(areaGrpIndex).areas
