@@ -30,6 +30,12 @@ Public Module TestApp
         myStatisticForm = New StatisticForm
         myDayStatisticForm = New dayStatisticForm
         myAllStatisticForm = New allStatisticForm
+        For Each f As Form In New Form() {myNewProForm, myAreaEditForm, myEMcomEditForm, myHistoryForm, myStatisticForm}
+            myFormMan.addChildForm(f)
+        Next
+        For Each f As Form In New Form() {myBrowerDataForm, myDayStatisticForm, myAllStatisticForm}
+            myFormMan.addParentForm(f)
+        Next
         loadProPublic()
         loadBDuserPublic()
     End Sub
