@@ -4,8 +4,11 @@ Public Class UserTests
     End Sub
 
     <Fact>
-    Public Sub readVolSaysNothingForTheSameVersionAndWarnsForAnother()
+    Public Sub readVolSaysNothingForTheSameVersionOrNoAnswerAndWarnsForAnother()
         Assert.Empty(answerMsgBoxes(AddressOf readVol))
+        webAddr = "http://127.0.0.1:1/"
+        Assert.Empty(answerMsgBoxes(AddressOf readVol))
+        webAddr = standInAddr
         Dim ownVol As String = vol
         vol = "2000.1.1"
         Try
