@@ -7,42 +7,26 @@ Module publicFunction
     ''' Appends a to b: getAreaStrs folds each region's names after the ones already gathered.
     ''' </summary>
     Public Function strsAddStrs(ByVal a() As String, ByVal b() As String) As String()
-        Dim res(b.Length + a.Length - 1) As String
-        b.CopyTo(res, 0)
-        a.CopyTo(res, b.Length)
-        Return res
+        Return b.Concat(a).ToArray()
     End Function
 
     Public Function byteAddtoBytes(ByVal b As Byte, ByVal bs() As Byte) As Byte()
-        Dim res(bs.Length) As Byte
-        bs.CopyTo(res, 0)
-        res(bs.Length) = b
-        Return res
+        Return bs.Concat({b}).ToArray()
     End Function
 
     Public Function emailAddToEmails(ByVal e As email, ByVal es() As email) As email()
-        Dim res(es.Length) As email
-        es.CopyTo(res, 0)
-        res(es.Length) = e
-        Return res
+        Return es.Concat({e}).ToArray()
     End Function
 
     Public Function removeStrFromStrs(ByVal index As Integer, ByVal strs() As String) As String()
-        Dim res(strs.Length - 2) As String
-        Array.Copy(strs, 0, res, 0, index)
-        Array.Copy(strs, index + 1, res, index, strs.Length - index - 1)
-        Return res
+        Return strs.Where(Function(s, i) i <> index).ToArray()
     End Function
 
     ''' <summary>
     ''' Joins the arrays in order, so the values of several day files follow each other.
     ''' </summary>
     Public Function int16ssToint16s(ByVal int16ss()() As Int16) As Int16()
-        Dim res As New Generic.List(Of Int16)
-        For Each int16s As Int16() In int16ss
-            res.AddRange(int16s)
-        Next
-        Return res.ToArray()
+        Return int16ss.SelectMany(Function(int16s) int16s).ToArray()
     End Function
 
     ''' <summary>
