@@ -15,7 +15,7 @@ Module HistoryPublic
     End Sub
 
     Public Sub myHistoryForm_historySelectChange(ByVal sender As historyForm, ByVal v As viewHistory)
-        AddHandler v.msgChange, AddressOf history_msgChange
+        AddHandler v.msgChange, AddressOf thread_msgChange
         AddHandler v.loadDataChange, AddressOf history_loadDataChange
         AddHandler v.stopLoadChange, AddressOf history_stopLoadChange
         myMainForm.drawMsgBox.clearText()
@@ -27,10 +27,6 @@ Module HistoryPublic
     ''' <summary>
     ''' viewHistory raises its messages and its cancel on its loading thread.
     ''' </summary>
-    Public Sub history_msgChange(ByVal sender As viewHistory, ByVal msg As String, ByVal msgClass As Byte)
-        myMainForm.BeginInvoke(New Action(Of String, Byte)(AddressOf myMainForm.drawMsgBox.drawText), msg, msgClass)
-    End Sub
-
     Public Sub history_stopLoadChange(ByVal sender As viewHistory)
         myMainForm.BeginInvoke(New MethodInvoker(AddressOf stopLoadingChange))
     End Sub

@@ -103,7 +103,7 @@ Module proPublic
         AddHandler myEmailBank.loadDataChange, AddressOf myEmailBank_loadDataChange
         AddHandler myEmailBank.msgChange, AddressOf myEmailBank_msgChange
         AddHandler myEmailBank.stopLoadChange, AddressOf myEmailBank_stopLoadChange
-        AddHandler p.msgChange, AddressOf myPro_msgChange
+        AddHandler p.msgChange, AddressOf thread_msgChange
         AddHandler p.searchStopChange, AddressOf myPro_searchStopChange
         AddHandler p.StatisticMan.SpointsChange, AddressOf StatisticMan_SpointsChange
         setProMenus(True)
@@ -157,9 +157,9 @@ Module proPublic
     End Sub
 
     ''' <summary>
-    ''' The search raises on its own thread: the window draws on its own.
+    ''' The search and a loading history raise on their own threads: the window draws on its own.
     ''' </summary>
-    Public Sub myPro_msgChange(ByVal sender As Pro, ByVal msg As String, ByVal msgClass As Byte)
+    Public Sub thread_msgChange(ByVal sender As Object, ByVal msg As String, ByVal msgClass As Byte)
         myMainForm.BeginInvoke(New Action(Of String, Byte)(AddressOf myMainForm.drawMsgBox.drawText), msg, msgClass)
     End Sub
 

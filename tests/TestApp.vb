@@ -20,7 +20,7 @@ Public Module TestApp
         webAddr = standInAddr
         searchAddr = standInAddr
         myMainForm = New mainform()
-        myMainForm.CreateControl()
+        Dim handle As IntPtr = myMainForm.Handle
         myFormMan = New formMan(myMainForm)
         myNewProForm = New newProForm
         myAreaEditForm = New areaEditForm
