@@ -1,14 +1,16 @@
 ' STAND-IN, not the real hosts: a small stand-in for the three hosts that the program cannot reach
 ' here, on one HttpListener at 127.0.0.1 and the port it is given:
 ' - the product website at webAddr: the files of site/ (js/vol.js with the program's own version,
-'   index.htm, user/forgetPasswd.htm) and js/serverIP.js, which names this stand-in as the user server;
+'   index.htm, also served for /, user/forgetPasswd.htm) and js/serverIP.js, which names this
+'   stand-in as the user server;
 ' - the user server at serverAddr, a sign-in and billing service: RegUser/login.asp answers
 '   "buyDateOut" (unpaid) to every login; only a test's own call to makePaid makes a user paid, and
 '   then it answers "userLoginOK <id>" for that user and password and "userErr" for a wrong password.
 '   RegUser/getEmail.asp, the export page, decodes the addresses of a paid user's login and answers
 '   them in the letter code of returnWebData; anything else gets "userErr";
 ' - the search engine: s?wd=...&pn=... searches corpus.txt (a page a line: URL, tab, text) for every
-'   word of wd and answers a result page of at most 10 results from pn on.
+'   word of wd, a phrase in double quotes taken whole without its quotes, and answers a result page
+'   of at most 10 results from pn on.
 Module StandIn
     Sub Main(ByVal args() As String)
         Dim port As Integer = 8090
@@ -108,6 +110,7 @@ Public Class StandInServer
             Case "/s"
                 reply = search(Uri.UnescapeDataString(q("wd")), CInt(q("pn")))
             Case Else
+                If path = "/" Then path = "/index.htm"
                 Dim file As String = IO.Path.Combine(folder, "site" & path)
                 If path.Contains("..") Or Not IO.File.Exists(file) Then Return Nothing
                 Return IO.File.ReadAllBytes(file)
@@ -158,7 +161,7 @@ Public Class StandInServer
     End Function
 
     Private Function search(ByVal wd As String, ByVal pn As Integer) As String
-        Dim words() As String = wd.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+        Dim words() As String = (From m As Match In Regex.Matches(wd, """[^""]*""|[^\s""]+") Select m.Value.Trim(""""c)).ToArray()
         Dim html As New Text.StringBuilder("<html><head><meta charset=""utf-8""><title>" & Net.WebUtility.HtmlEncode(wd) & "</title></head><body><div id=""content_left"">" & vbLf)
         Dim found As Integer = 0
         For Each page As String() In pages
