@@ -11,14 +11,14 @@ Public Class Statistic
     Public dateBytes()()As Byte
     
     Sub New(ByVal file As String)
-        Dim fs As New System.IO.FileStream(file, IO.FileMode.Open)
+        Dim fs As New System.IO.FileStream(file, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
         Dim dateBytes(4) As Byte
         fs.Read(dateBytes, 0, dateBytes.Length)
         Me.dateBytes = New Byte()() {dateBytes}
         
         ' This is everything after the 5-byte header, so a 17-byte file gives 12 bytes here and 6
         ' values below; an odd trailing byte is dropped by the \ 2.
-        Dim bufferByte(fs.Length - dateBytes.Length - 1) As Byte
+        Dim bufferByte(Math.Max(fs.Length - dateBytes.Length, 0) - 1) As Byte
         fs.Read(bufferByte, 0, bufferByte.Length)
         fs.Close()
        
@@ -51,7 +51,7 @@ Public Class Statistic
         Dim tempDatas() As Int16
         Dim subBytes(1)As Byte
         For i = 0 To files.Length - 1
-            fs = New IO.FileStream(files(i), IO.FileMode.Open)
+            fs = New IO.FileStream(files(i), IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
             ' A file this short is deleted if possible and dropped from files, and the whole pass
             ' restarts at 上 with arrays sized to the shorter list, so files already read are read
             ' again.

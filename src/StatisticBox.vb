@@ -76,9 +76,9 @@ Public Class StatisticBox
         ' places the segment from the newest stored value to the incoming point at the right edge.
         startLoc += 2
         y1 = points(points.Length - 1) \ P
-        y1 = H - y1 + 1
+        y1 = H - y1
         x2 = point \ P
-        y2 = H - x2 + 1
+        y2 = H - x2
         Bdraw.DrawLine(linePen, startLoc, y1, startLoc + 2, y2)
         ' The window is shifted only after drawing, so on the next call the incoming point is
         ' drawn as part of points.

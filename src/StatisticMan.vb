@@ -109,6 +109,7 @@ Public Class StatisticMan
 	Private Sub addPoint(ByVal point As Integer)
 		Dim tempBytes() As Byte  = intToBytes_2B(point)
 		fs.Write(tempBytes, 0, tempBytes.Length)
+		fs.Flush()
 	End Sub
 	
 	Private Sub Timer_Tick(ByVal sender As Object,ByVal e As EventArgs)

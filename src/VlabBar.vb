@@ -65,6 +65,7 @@ Public Class VlabBar
             Dim r As RectangleF = rf
             Bdraw.DrawString(strY, myFont14, textSB, r, f)
         Next
+        f.Dispose()
         Fdraw.DrawImage(Bbmp, BDrec)
         picBox.Refresh()
     End Sub

@@ -41,7 +41,7 @@ Public Class browerDataForm
         Dim iPageLength As Integer = Me.EmailDataList.Erows.Length
         Dim emails() As email = p.emailBank.getEmails(0, iPageLength)
         Me.EmailDataList.drawData(emails, False)
-        Dim lEmailLength As Long = myPro.emailBank.dataEmails.Length
+        Dim lEmailLength As Long = p.emailBank.dataEmails.Length
         Me.Text = "游览邮箱库 - " & "共" & Trim(Str(lEmailLength)) & "个邮箱地址"
         Dim iPageMaxIndex As Integer = lEmailLength \ iPageLength
         If lEmailLength Mod iPageLength > 0 Then iPageMaxIndex = iPageMaxIndex + 1

@@ -172,6 +172,7 @@ Public Class dataListDownBar
     ''' the page has not changed, which reloads it.
     ''' </summary>
     Public Sub TextBoxEnterChange()
+        If Me.maxIndex = -1 Then setMaxPageIndex(-1) : Exit Sub
         Dim n As Integer = Val(Trim(Me.pageTextBox.Text)) - 1
         If n < 0 Then n = 0
         If n > Me.maxIndex Then n = Me.maxIndex

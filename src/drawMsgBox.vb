@@ -4,7 +4,7 @@ Public Class drawMsgBox
     ''' pixels from the top of the picture box.
     ''' </summary>
     Private lowlength As Byte
-    Private lowHeight As Byte = 18
+    Private lowHeight As Integer = 18
     Private g As Graphics
     Private b As Bitmap
     Private rec As Rectangle

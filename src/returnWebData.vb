@@ -22,7 +22,7 @@ Public Class returnWebData
         Next
 
         addr = intStrToStr(addrs)
-        url = aspAddr & "?ID=" & Trim(Str(userLogin.userID)) & "&user=" & userLogin.userName & "&data=" & addr
+        url = aspAddr & "?ID=" & Trim(Str(userLogin.userID)) & "&user=" & strToURL(userLogin.userName, "utf-8") & "&data=" & addr
         retStr = readWeb(url, "")
         Select Case retStr
             Case "", "userErr", "dataErr", "IPerr", "DateOut", "IDerr" ''from server

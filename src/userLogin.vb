@@ -38,7 +38,7 @@ Public Class userLogin
         userID = -1
         Dim readString As String, userFlag As String, loginID As Integer, parts() As String
         Dim url As String
-        url = serverAddr & "RegUser/login.asp?user=" & user & "&P=" & passwd
+        url = serverAddr & "RegUser/login.asp?user=" & strToURL(user, "utf-8") & "&P=" & strToURL(passwd, "utf-8")
         readString = webFunction.readWeb(url, "")
         readString = myTrim(readString)
         If readString = "" Then

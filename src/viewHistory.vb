@@ -162,7 +162,7 @@ Public Class viewHistory
     ''' stops at the end. For example, with 100 records, startIndex 90 and length 20 it returns 10.
     ''' </summary>
     Function getData(startIndex As Long, length As Integer) As email()
-        If Emails Is Nothing Then Me.loadData()
+        If Emails Is Nothing Then Me.loadData_T()
         Dim temp As email
         Dim i As Long = startIndex
         Dim res(-1) As email

@@ -24,6 +24,13 @@ Public Class BrowseTests
             Assert.Equal(50 Mod rows, shown)
             Assert.Equal(49, myBrowerDataForm.EmailDataList.Erows(shown - 1).email.tag)
             Assert.Equal(10, p.emailBank.getEmails(40, rows).Length)
+            Dim other As New Pro(tempDir(), "其他", New Byte() {30}, New Byte() {0})
+            Assert.True(other.emailBank.addEmail(New email("http://page.example/other", "b@qq.com")))
+            other.emailBank.loadData()
+            Assert.True(pumpUntil(Function() other.emailBank.dataEmails IsNot Nothing, 10))
+            myBrowerDataForm.loadDatas(other)
+            Assert.Contains("共1个", myBrowerDataForm.Text)
+            myBrowerDataForm.loadDatas(p)
             myBrowerDataForm.Close()
             Assert.Null(p.emailBank.dataEmails)
         Finally

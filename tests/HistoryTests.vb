@@ -32,5 +32,6 @@ Public Class HistoryTests
         v.loadData()
         Assert.True(pumpUntil(Function() v.Emails IsNot Nothing, 10))
         Assert.Equal(expected.Take(14), lines(v.Emails))
+        Assert.Equal(expected.Take(5), lines(New viewHistory(p, cut).getData(0, 5)))
     End Sub
 End Class

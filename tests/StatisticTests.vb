@@ -22,6 +22,8 @@ Public Class StatisticTests
         Next
         Dim files() As String = p.StatisticMan.getFiles()
         Dim names() As String = p.StatisticMan.getFileNames()
+        Assert.Equal({1200, 1200}, New Statistic(files(0)).get24Points())
+        Assert.Equal({1200, 1200}, New Statistic(files).get24Points())
         p.StatisticMan.Dispose()
         Assert.Equal(Now.Year & "年" & Now.Month & "月" & Now.Day & "日", names.Single())
         Assert.EndsWith(getDateYMDHUstr(True, True, True, False, False) & ".sta", files.Single())
@@ -60,5 +62,8 @@ Public Class StatisticTests
         Dim texts As List(Of String) = answerMsgBoxes(Sub() myStatisticForm_statisticSelectChange(myStatisticForm, New Statistic(file)))
         Assert.Contains("用时：5分0秒", texts.Single())
         Assert.Contains("搜索邮箱数：100", texts.Single())
+        IO.File.WriteAllBytes(file, New Byte() {1, 2, 3})
+        texts = answerMsgBoxes(Sub() myStatisticForm_statisticSelectChange(myStatisticForm, New Statistic(file)))
+        Assert.Contains("用时：0秒", texts.Single())
     End Sub
 End Class

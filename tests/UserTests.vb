@@ -52,6 +52,9 @@ Public Class UserTests
         server.makePaid("paid1", "right")
         u.login(serverAddr, "paid1", "wrong", False)
         Assert.Equal({"用户服务已到期。", "用户验证失败。"}, errs)
+        server.makePaid("a&b", "p&w#1")
+        u.login(serverAddr, "a&b", "p&w#1", False)
+        Assert.True(u.logined)
 
         myLoginForm.userTB.Text = "paid1"
         myLoginForm.PasswdTB.Text = "right"
