@@ -63,7 +63,7 @@ Public Class viewHistory
         Dim emailCountByte(2) As Byte
         ' The file is a series of groups, each a 3-byte length followed by that many bytes. The
         ' first group is the header, split on "_" into start index and date.
-        Dim r As New IO.FileStream(file, IO.FileMode.Open)
+        Dim r As New IO.FileStream(file, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
         res = readByteGrp(r)
         r.Close()
         content = System.Text.Encoding.Default.GetString(res)
@@ -76,7 +76,7 @@ Public Class viewHistory
     Sub loadData_T()
         RaiseEvent msgChange(Me, "正在打开历史数据【" & Trim(Str(startIndex)) & "】...按esc取消", 0)
         Dim emailCountByte(2) As Byte
-        Dim r As New IO.FileStream(file, IO.FileMode.Open)
+        Dim r As New IO.FileStream(file, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
         Dim fileLength As Long = r.Length
         Dim haveReadAll As Long
         Dim buffer() As Byte

@@ -6,6 +6,8 @@ Public Class HistoryTests
     <Fact>
     Public Sub aRunIsListedByItsViewNameAndOpensInTheBrowseWindow()
         Dim p As Pro = SearchRun.run()
+        ' Held open for writing, as a search that is still running holds its history file.
+        Dim running As New IO.FileStream(IO.Directory.GetFiles(p.keyWordDir, "*.his").Single(), IO.FileMode.Append)
         myHistoryForm.loadPro(p)
         Dim name As String = myHistoryForm.historyList.Items(0)
         Assert.StartsWith("【0】 ", name)
@@ -20,6 +22,7 @@ Public Class HistoryTests
         Assert.Equal(Enumerable.Range(0, 15), chosen.Emails.Select(Function(e) e.tag))
         Assert.Contains(name, myBrowerDataForm.Text)
         myBrowerDataForm.Close()
+        running.Close()
     End Sub
 
     <Fact>
