@@ -23,13 +23,13 @@ Public Class EMcomEditForm
         Next
     End Sub
 
-    Sub addEMcoms(ByVal m As EMcomMan, ByVal cowLength As Integer)
+    Sub addEMcoms(ByVal m As EMcomMan, ByVal columnLength As Integer)
         Dim newCBs(m.EMcoms.Length - 1) As CheckBox
         For i As Integer = 0 To newCBs.Length - 1
             newCBs(i) = New CheckBox
             With newCBs(i)
                 .Size = New Size(100, 18)
-                .Location = New Point((i Mod cowLength) * 120 + 20, (i \ cowLength) * 30 + 20)
+                .Location = New Point((i Mod columnLength) * 120 + 20, (i \ columnLength) * 30 + 20)
                 .Text = m.EMcoms(i)
                 .Checked = True
                 AddHandler .CheckedChanged, AddressOf EMcomCB_CheckedChanged

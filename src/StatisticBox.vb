@@ -7,7 +7,7 @@ Public Class StatisticBox
     Public H As Integer = 40
     Public oldPL As Integer = 1
     Private picBox As PictureBox
-    Public girdWL As Integer = 12
+    Public gridWL As Integer = 12
     Public Event reDataChange(ByVal sender As StatisticBox)
     ''' <summary>
     ''' Holds the oldest value first. drawPoint drops points(0) and appends the new value, so the
@@ -41,7 +41,7 @@ Public Class StatisticBox
         ' The array starts as 120 zeros, so the line begins flat along the bottom edge.
         ReDim points(W \ 2 - 1)
         Fdraw.FillRectangle(BDSB, BDrec)
-        drawGrid(Fdraw, girdWL, 1)
+        drawGrid(Fdraw, gridWL, 1)
         picBox.Refresh()
     End Sub
     ''' <summary>
@@ -51,7 +51,7 @@ Public Class StatisticBox
     ''' </summary>
     Public Sub drawPoint(ByVal point As Integer)
         Dim P As Integer = 1
-        Dim i, startLoc, y1, x2, y2 As Integer
+        Dim i, startLoc, y1, y2 As Integer
         For i = 0 To points.Length - 1
             While P * H < points(i)
                 P += 1
@@ -61,15 +61,15 @@ Public Class StatisticBox
             P += 1
         End While
         Bdraw.FillRectangle(BDSB, BDrec)
-        drawGrid(Bdraw, 12, P)
+        drawGrid(Bdraw, gridWL, P)
         For i = 0 To points.Length - 2
             ' Segment i runs two pixels, from i*2-1 to i*2+1, and joins value i to value i+1 of
             ' the stored window.
             startLoc = i * 2 - 1
             y1 = points(i) \ P
             y1 = H - y1
-            x2 = points(i + 1) \ P
-            y2 = H - x2
+            y2 = points(i + 1) \ P
+            y2 = H - y2
             Bdraw.DrawLine(linePen, startLoc, y1, startLoc + 2, y2)
         Next
         ' After the loop, startLoc is the start of the last stored segment. Stepping 2 further
@@ -77,8 +77,8 @@ Public Class StatisticBox
         startLoc += 2
         y1 = points(points.Length - 1) \ P
         y1 = H - y1
-        x2 = point \ P
-        y2 = H - x2
+        y2 = point \ P
+        y2 = H - y2
         Bdraw.DrawLine(linePen, startLoc, y1, startLoc + 2, y2)
         ' The window is shifted only after drawing, so on the next call the incoming point is
         ' drawn as part of points.

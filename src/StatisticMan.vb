@@ -136,10 +136,10 @@ Public Class StatisticMan
 				 if fs Is Nothing Then makeFs()
 				 ' Finds since the last tick, written as one 2-byte value that Statistic reads
 				 ' back as Int16.
-				 Dim dataMicrometer As Integer = pro.DataLength - oldDataLength 			 
+				 Dim newDataLength As Integer = pro.DataLength - oldDataLength 			 
 				 oldDataLength = pro.DataLength
-				 Call addPoint(dataMicrometer)
-				 RaiseEvent SpointsChange(Me,dataMicrometer)
+				 Call addPoint(newDataLength)
+				 RaiseEvent SpointsChange(Me,newDataLength)
 		End Select
 	End Sub
 End Class

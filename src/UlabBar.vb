@@ -38,19 +38,19 @@ Public Class UlabBar
         parent.Controls.Add(picBox)
     End Sub
     ''' <summary>
-    ''' Writes the hour labels 0 to girdWL, one per grid column, and office shifts them all
-    ''' sideways. Label i is drawn at x = 18 + office + i*30, which is x = office + i*30 in chart
+    ''' Writes the hour labels 0 to gridWL, one per grid column, and offset shifts them all
+    ''' sideways. Label i is drawn at x = 18 + offset + i*30, which is x = offset + i*30 in chart
     ''' coordinates, because the bar starts 18 pixels left of the chart.
     ''' </summary>
-    Public Sub drawBar(ByVal office As Integer)
+    Public Sub drawBar(ByVal offset As Integer)
         Bdraw.FillRectangle(BDSB, BDrec)
-        Dim girdWL As Integer = daySB.girdWL
-        Dim girdW As Integer = daySB.pointSpace
+        Dim gridWL As Integer = daySB.gridWL
+        Dim gridW As Integer = daySB.pointSpace
         Dim strX As String
         Dim i, x, y As Integer
-        x += height + office
+        x += height + offset
         y = 1
-        For i = 0 To girdWL
+        For i = 0 To gridWL
             ' Str puts a leading space before non-negative numbers, and Trim removes it so the
             ' length check counts digits only.
             strX = Trim(Str(i))
@@ -60,7 +60,7 @@ Public Class UlabBar
                 Bdraw.DrawString(strX, myFont14, textSB, x - 5, y)
             End If
 
-            x += girdW
+            x += gridW
         Next
         Fdraw.DrawImage(Bbmp, BDrec)
         picBox.Refresh()

@@ -39,9 +39,9 @@ Public Class VlabBar
     End Sub
     ''' <summary>
     ''' Draws one value label per horizontal grid line, with the highest at the top, right-aligned
-    ''' in a 45 by 18 box. office moves all the labels up or down.
+    ''' in a 45 by 18 box. offset moves all the labels up or down.
     ''' </summary>
-    Public Sub drawBar(ByVal office As Integer)
+    Public Sub drawBar(ByVal offset As Integer)
         Bdraw.FillRectangle(BDSB, BDrec)
         Dim ints() As Integer = daySB.getVlabInts()
         ' getVlabInts lists values from the bottom up, so reversing the array puts the highest
@@ -50,7 +50,7 @@ Public Class VlabBar
         Dim i As Integer
         ' This equals the chart's oldPL, which drawPoints never sets below 1, so the division
         ' below always has a non-zero divisor.
-        Dim girdHL As Integer = ints.Length - 1
+        Dim gridHL As Integer = ints.Length - 1
         Dim x As Single = 1
         Dim f As New StringFormat(StringFormatFlags.DirectionRightToLeft)
         Dim strY As String
@@ -59,8 +59,8 @@ Public Class VlabBar
             strY = Trim(Str(ints(i)))
             ' Label i sits at the height of grid line i on the chart, plus the 18-pixel top
             ' margin. With oldPL=3 and H=400, 1200 is at 18, 800 at 151, 400 at 284 and 0 at 418,
-            ' before office is added.
-            Y1 = i * daySB.H \ girdHL + topAndBottomSpace + office
+            ' before offset is added.
+            Y1 = i * daySB.H \ gridHL + topAndBottomSpace + offset
             Dim rf As RectangleF = New RectangleF(x, Y1, width, topAndBottomSpace)
             Dim r As RectangleF = rf
             Bdraw.DrawString(strY, myFont14, textSB, r, f)

@@ -19,7 +19,7 @@ Public Class allStatisticForm
     ''' </summary>
     Public Overrides Sub loadStatistic(ByVal s As Statistic)
         points = s.get24Points()
-        DownBar.setMaxPageIndex((points.Length - 1) \ daySB.girdWL)
+        DownBar.setMaxPageIndex((points.Length - 1) \ daySB.gridWL)
         daySB.drawPoints(points, 0)
         Me.Text = "全部搜索统计 - 共" & points.Length & "小时 - 搜索邮箱数：" & s.getEmailLength()
     End Sub

@@ -26,38 +26,38 @@ Public Class areaEditForm
 	''' follows the new selection.
 	''' </summary>
 	Public Sub setAreas(ByVal areasIndexs() As Byte)
-		Dim Index1 As Integer
-		For Index1 = 0 To areaCBs.Length - 1
-			areaCBs(Index1).Checked = False
-		Next Index1
+		Dim i As Integer
+		For i = 0 To areaCBs.Length - 1
+			areaCBs(i).Checked = False
+		Next i
 
-		For Index1 = 0 To areasIndexs.Length - 1
-			areaCBs(areasIndexs(Index1)).Checked = True
-		Next Index1
+		For i = 0 To areasIndexs.Length - 1
+			areaCBs(areasIndexs(i)).Checked = True
+		Next i
 	End Sub
 
 	''' <summary>
-	''' Lays the boxes out in a grid of cowLength columns. For example, with cowLength 5, index 7
-	''' goes to row 1, column 2, at (180, 50). Every box starts checked, which matches the
+	''' Lays the boxes out in a grid of columnLength columns. For example, with columnLength 5,
+	''' index 7 goes to row 1, column 2, at (180, 50). Every box starts checked, which matches the
 	''' designer's initial title.
 	''' </summary>
-	Sub addAreas(ByVal m As areaMan, ByVal cowLength As Integer)
+	Sub addAreas(ByVal m As areaMan, ByVal columnLength As Integer)
 		Dim newAreaCBs(m.areaGrps.Length - 1) As CheckBox
-		Dim Index1, rowIndex, cowIndex, lastX, lastY As Integer
-		For Index1 = 0 To newAreaCBs.Length - 1
-			newAreaCBs(Index1) = New CheckBox
-			With newAreaCBs(Index1)
+		Dim i, rowIndex, columnIndex, lastX, lastY As Integer
+		For i = 0 To newAreaCBs.Length - 1
+			newAreaCBs(i) = New CheckBox
+			With newAreaCBs(i)
 				.Size = New Size(64, 18)
-				rowIndex = Index1 \ cowLength
-				cowIndex = Index1 Mod cowLength
-				lastX = cowIndex * 80 + 20
+				rowIndex = i \ columnLength
+				columnIndex = i Mod columnLength
+				lastX = columnIndex * 80 + 20
 				lastY = rowIndex * 30 + 20
 				.Location = New Point(lastX, lastY)
-				.Text = m.areaGrps(Index1).name
+				.Text = m.areaGrps(i).name
 				.Checked = True
-				AddHandler newAreaCBs(Index1).CheckedChanged, AddressOf areaCB_CheckedChanged
+				AddHandler newAreaCBs(i).CheckedChanged, AddressOf areaCB_CheckedChanged
 			End With
-		Next Index1
+		Next i
 		Me.Controls.AddRange(newAreaCBs)
 		areaCBs = newAreaCBs
 		AddHandler OKBT.Click, AddressOf okBT_Click
@@ -68,20 +68,20 @@ Public Class areaEditForm
 	''' regions checked.
 	''' </summary>
 	Sub areaCB_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-		Dim Index1, checkedCount As Integer
-		For Index1 = 0 To areaCBs.Length - 1
-			If areaCBs(Index1).Checked Then
+		Dim i, checkedCount As Integer
+		For i = 0 To areaCBs.Length - 1
+			If areaCBs(i).Checked Then
 				checkedCount = checkedCount + 1
 			End If
-		Next Index1
-		Dim Text1 As String
-		Text1 = "地区："
+		Next i
+		Dim title As String
+		title = "地区："
 		If checkedCount = areaCBs.Length Then '判定是否为全部地区
-			Text1 = Text1 & "全部地区"
+			title = title & "全部地区"
 		Else
-			Text1 = Text1 & Trim(Str(checkedCount)) & "个地区"
+			title = title & Trim(Str(checkedCount)) & "个地区"
 		End If
-		Me.Text = Text1
+		Me.Text = title
 	End Sub
 
 	Event OKchange(ByVal areasIndexs As Byte())
@@ -91,12 +91,12 @@ Public Class areaEditForm
 	''' </summary>
 	Sub okBT_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 		Dim areasIndexs(-1) As Byte
-		Dim Index1 As Byte
-		For Index1 = 0 To areaCBs.Length - 1
-			If areaCBs(Index1).Checked Then
-				areasIndexs = publicFunction.byteAddtoBytes(Index1, areasIndexs)
+		Dim i As Byte
+		For i = 0 To areaCBs.Length - 1
+			If areaCBs(i).Checked Then
+				areasIndexs = publicFunction.byteAddtoBytes(i, areasIndexs)
 			End If
-		Next Index1
+		Next i
 		RaiseEvent OKchange(areasIndexs)
 	End Sub
 

@@ -65,13 +65,13 @@ Public Class areaMan
 	''' throws IndexOutOfRangeException.
 	''' </summary>
 	Function getAreaStrsLength(ByVal areaGrpIndexs() As Byte) As Integer
-		Dim Index1 As Integer
+		Dim i As Integer
 		Dim areaGrpIndex As Integer
 		Dim length As Integer
-		For Index1 = 0 To areaGrpIndexs.Length - 1
-			areaGrpIndex = areaGrpIndexs(Index1)
+		For i = 0 To areaGrpIndexs.Length - 1
+			areaGrpIndex = areaGrpIndexs(i)
 			length = length + areaGrps(areaGrpIndex).areas.Length
-		Next Index1
+		Next i
 		Return length
 	End Function
 	''' <summary>
@@ -82,12 +82,12 @@ Public Class areaMan
 	Function getAreaStrs(ByVal areaGrpIndexs() As Byte) As String()
 		Dim areaStrs(-1) As String
 		Dim areas() As String
-		Dim Index1 As Integer, areaGrpIndex As Byte
-		For Index1 = 0 To areaGrpIndexs.Length - 1
-			areaGrpIndex = areaGrpIndexs(Index1)
+		Dim i As Integer, areaGrpIndex As Byte
+		For i = 0 To areaGrpIndexs.Length - 1
+			areaGrpIndex = areaGrpIndexs(i)
 			areas = areaGrps(areaGrpIndex).areas
 			areaStrs = publicFunction.strsAddStrs(areas, areaStrs)
-		Next Index1
+		Next i
 		Return areaStrs
 	End Function
 
@@ -97,11 +97,11 @@ Public Class areaMan
 	''' </summary>
 	Function makeDefaultAreaIndexs() As Byte()
 		Dim areaIndexs(areaGrps.Length - 1) As Byte
-		Dim Index1 As Byte
-		' Index1 is a Byte, which holds every index of the 31-entry table.
-		For Index1 = 0 To areaGrps.Length - 1
-			areaIndexs(Index1) = Index1
-		Next Index1
+		Dim i As Byte
+		' i is a Byte, which holds every index of the 31-entry table.
+		For i = 0 To areaGrps.Length - 1
+			areaIndexs(i) = i
+		Next i
 		Return areaIndexs
 	End Function
 

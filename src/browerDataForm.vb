@@ -92,7 +92,7 @@ Public Class browerDataForm
     ''' Opens the selected address's source page in the default browser. Nothing happens unless the
     ''' stored url parses as an absolute http or https URI.
     ''' </summary>
-    Public Sub DownBar_browserClick(ByVal semder As dataListDownBar)
+    Public Sub DownBar_browserClick(ByVal sender As dataListDownBar)
         If EmailDataList.selectRow Is Nothing Then MsgBox("请先选择一个邮箱地址") : Exit Sub
         Dim selectEmail As email = EmailDataList.selectRow.email
         Dim sourceUri As Uri = Nothing
@@ -161,7 +161,7 @@ Public Class browerDataForm
         ' Any write failure is reduced to one generic message, and the success message is then
         ' skipped.
         Try
-            whiteSesFile(emails, strFilePath)
+            writeSesFile(emails, strFilePath)
         Catch ex As Exception
             MsgBox("写文件错误！未知原因")
             Return
@@ -170,7 +170,7 @@ Public Class browerDataForm
     End Sub
     ''' <summary>
     ''' Follows the same steps as the .ses export (sign-in check, default folder and name, extension
-    ''' fix, filtering), but with a txt filter and whiteTxtFile as the writer.
+    ''' fix, filtering), but with a txt filter and writeTxtFile as the writer.
     ''' </summary>
     Public Sub DownBar_exportTxtClick(ByVal sender As dataListDownBar)
         If userPublic.myUserLogin Is Nothing Then MsgBox("请先登陆483邮用户。") : Exit Sub
@@ -207,7 +207,7 @@ Public Class browerDataForm
         emails = getEmailByAspUrl(emails)
         If emails Is Nothing = True Then Exit Sub
         Try
-            whiteTxtFile(emails, strFilePath)
+            writeTxtFile(emails, strFilePath)
         Catch ex As Exception
             MsgBox("写文件错误！未知原因")
             Return

@@ -8,9 +8,9 @@ Public Class dayStatisticBox
     ''' </summary>
     Public oldPL As Integer = 1
     Public picBox As PictureBox
-    Public girdWL As Integer = 24
+    Public gridWL As Integer = 24
     ''' <summary>
-    ''' With W=720, girdWL=24 and pointSpace=30, grid columns fall every 720\24 = 30 pixels. That is
+    ''' With W=720, gridWL=24 and pointSpace=30, grid columns fall every 720\24 = 30 pixels. That is
     ''' the same spacing as the plotted points, so each point sits on a column line.
     ''' </summary>
     Public pointSpace As Integer = 30
@@ -48,18 +48,18 @@ Public Class dayStatisticBox
         parent.Controls.Add(picBox)
         maxPointLength = W \ pointSpace
         Fdraw.FillRectangle(BDSB, BDrec)
-        drawGrid(Fdraw, girdWL, 1)
+        drawGrid(Fdraw, gridWL, 1)
         picBox.Refresh()
     End Sub
     ''' <summary>
-    ''' Takes one page of girdWL values from a longer series and plots it. With 30 values, page 0
+    ''' Takes one page of gridWL values from a longer series and plots it. With 30 values, page 0
     ''' gives indexes 0 to 23, and page 1 gives indexes 24 to 29, which is six values.
     ''' </summary>
     Public Sub drawPoints(ByVal points() As Integer, ByVal pageIndex As Integer)
-        Dim startIndex As Integer = pageIndex * girdWL
+        Dim startIndex As Integer = pageIndex * gridWL
         Dim pointLength As Integer = points.Length - startIndex
-        If pointLength > girdWL Then
-            pointLength = girdWL
+        If pointLength > gridWL Then
+            pointLength = gridWL
         End If
         Dim newPoints(pointLength - 1) As Integer
         Dim tempIndex As Integer = startIndex
@@ -74,7 +74,7 @@ Public Class dayStatisticBox
         Me.points = points
         Dim P As Integer
         Dim i As Integer
-        Dim x1, x2, y2, y4 As Integer
+        Dim x1, y1, y2 As Integer
         P = 1
         For i = 0 To points.Length - 1
             ' Finds the smallest P for which P*H is at least every value, so the tallest value
@@ -85,16 +85,16 @@ Public Class dayStatisticBox
             End While
         Next
         Bdraw.FillRectangle(BDSB, BDrec)
-        drawGrid(Bdraw, girdWL, P)
+        drawGrid(Bdraw, gridWL, P)
         For i = 0 To points.Length - 2
             ' Point i is drawn at x=(i+1)*pointSpace, so 24 values run from x=30 to x=720. y is
             ' measured up from the bottom, so 950 with P=3 gives 950\3=316 and y=400-316=84.
             x1 = (i + 1) * pointSpace
-            y2 = Me.points(i) \ p
+            y1 = Me.points(i) \ P
+            y1 = H - y1
+            y2 = Me.points(i + 1) \ P
             y2 = H - y2
-            x2 = Me.points(i + 1) \ p
-            x2 = H - x2
-            Bdraw.DrawLine(linePen, x1, y2, x1 + pointSpace, x2)
+            Bdraw.DrawLine(linePen, x1, y1, x1 + pointSpace, y2)
         Next
         ' The scale is stored before the event is raised, so listeners that call getVlabInts see
         ' the new scale.

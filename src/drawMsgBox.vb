@@ -1,10 +1,10 @@
 Public Class drawMsgBox
     ''' <summary>
-    ''' Number of text rows. Each row is lowHeight pixels high, so the rows cover lowLength*18
+    ''' Number of text rows. Each row is rowHeight pixels high, so the rows cover rowLength*18
     ''' pixels from the top of the picture box.
     ''' </summary>
-    Private lowlength As Byte
-    Private lowHeight As Integer = 18
+    Private rowLength As Byte
+    Private rowHeight As Integer = 18
     Private g As Graphics
     Private b As Bitmap
     Private rec As Rectangle
@@ -19,20 +19,20 @@ Public Class drawMsgBox
     Private textSB As New SolidBrush(Color.Black)
     Private timerIndex As Integer
     Private drawIndex As Integer
-    Public Sub New(ByVal p As PictureBox, ByVal lowLength As Byte)
+    Public Sub New(ByVal p As PictureBox, ByVal rowLength As Byte)
         picBox = p
-        Me.lowlength = lowLength
+        Me.rowLength = rowLength
         rec = New Rectangle(0, 0, p.Width, p.Height)
         Dim i As Byte
-        ReDim recs(lowlength - 1)
+        ReDim recs(rowLength - 1)
         For i = 0 To recs.Length - 1
-            recs(i) = New Rectangle(0, lowHeight * i, p.Width, lowHeight)
+            recs(i) = New Rectangle(0, rowHeight * i, p.Width, rowHeight)
         Next
         b = New Bitmap(p.Width, p.Height)
         g = Graphics.FromImage(b)
         g.FillRectangle(backSB, rec)
         p.Image = b
-        ReDim texts(lowlength - 1)
+        ReDim texts(rowLength - 1)
 
     End Sub
     ''' <summary>
@@ -45,13 +45,13 @@ Public Class drawMsgBox
         timerIndex += 1
     End Sub
     ''' <summary>
-    ''' lowIndex must be below lowLength. Only that row's band is cleared, so the other rows keep
+    ''' rowIndex must be below rowLength. Only that row's band is cleared, so the other rows keep
     ''' their text; the text is drawn 2 pixels in from the left and top of the row.
     ''' </summary>
-    Public Sub drawText(ByVal text As String, ByVal lowIndex As Byte)
-        texts(lowIndex) = text
-        g.FillRectangle(backSB, recs(lowIndex))
-        g.DrawString(text, myFont12, textSB, 2, lowHeight * lowIndex + 2)
+    Public Sub drawText(ByVal text As String, ByVal rowIndex As Byte)
+        texts(rowIndex) = text
+        g.FillRectangle(backSB, recs(rowIndex))
+        g.DrawString(text, myFont12, textSB, 2, rowHeight * rowIndex + 2)
         picBox.Refresh()
     End Sub
     ''' <summary>
@@ -72,7 +72,7 @@ Public Class drawMsgBox
         For i = 0 To texts.Length - 1
             ' Skips rows that were never set or were emptied by clearText.
             If texts(i) <> Nothing And texts(i) <> "" Then
-                g.DrawString(texts(i), myFont12, textSB, 2, lowHeight * i + 2)
+                g.DrawString(texts(i), myFont12, textSB, 2, rowHeight * i + 2)
             End If
         Next
         picBox.Refresh()

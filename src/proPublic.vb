@@ -94,7 +94,7 @@ Module proPublic
     End Sub
 
     ''' <summary>
-    ''' Makes p the open project: its bank's events go to brwoerDataPublic's handlers, its search
+    ''' Makes p the open project: its bank's events go to browerDataPublic's handlers, its search
     ''' messages to the message box and its statistic to the live chart.
     ''' </summary>
     Public Sub openPro(ByVal p As Pro)

@@ -78,7 +78,7 @@ Module publicFunction
     ''' <summary>
     ''' Reads the yyyyMMddHHmmss of a history header as "2026年12月15日 22:05:09".
     ''' </summary>
-    Public Function DataTimeBStrToStr(ByVal s As String) As String
+    Public Function DateTimeBStrToStr(ByVal s As String) As String
         s = myTrim(s)
         If s.Length < 14 Then Return s
         Return Mid(s, 1, 4) & "年" & Val(Mid(s, 5, 2)) & "月" & Val(Mid(s, 7, 2)) & "日 " & Mid(s, 9, 2) & ":" & Mid(s, 11, 2) & ":" & Mid(s, 13, 2)
@@ -160,7 +160,7 @@ Module publicFunction
         Return ReWebData.returnWebEmails(myUserLogin, serverAddr & "RegUser/getEmail.asp", codes)
     End Function
 
-    Public Sub whiteTxtFile(ByVal emails() As email, ByVal path As String)
+    Public Sub writeTxtFile(ByVal emails() As email, ByVal path As String)
         Dim lines(emails.Length - 1) As String
         For i As Integer = 0 To emails.Length - 1
             lines(i) = emails(i).addr
@@ -171,7 +171,7 @@ Module publicFunction
     ''' <summary>
     ''' One address a line with its source URL after a tab.
     ''' </summary>
-    Public Sub whiteSesFile(ByVal emails() As email, ByVal path As String)
+    Public Sub writeSesFile(ByVal emails() As email, ByVal path As String)
         Dim lines(emails.Length - 1) As String
         For i As Integer = 0 To emails.Length - 1
             lines(i) = emails(i).addr & vbTab & emails(i).url

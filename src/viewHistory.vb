@@ -69,7 +69,7 @@ Public Class viewHistory
         content = System.Text.Encoding.Default.GetString(res)
         strs = content.Split("_")
         startIndex = Val(strs(0))
-        hisDate = DataTimeBStrToStr(strs(1))
+        hisDate = DateTimeBStrToStr(strs(1))
         ' For example, startIndex 12 gives "【12】 " followed by hisDate.
         viewName = "【" + Trim(Str(startIndex)) + "】 " + hisDate
     End Sub

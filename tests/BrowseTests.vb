@@ -50,8 +50,8 @@ Public Class BrowseTests
 
         Dim txt As String = IO.Path.Combine(tempDir(), "装修.txt")
         Dim ses As String = IO.Path.Combine(tempDir(), "装修.ses")
-        whiteTxtFile(getEmailByAspUrl(p.emailBank.dataEmails), txt)
-        whiteSesFile(getEmailByAspUrl(p.emailBank.dataEmails), ses)
+        writeTxtFile(getEmailByAspUrl(p.emailBank.dataEmails), txt)
+        writeSesFile(getEmailByAspUrl(p.emailBank.dataEmails), ses)
         Assert.Equal(expected.Select(Function(l) l.Split(" "c)(0)), IO.File.ReadAllLines(txt))
         Assert.Equal(expected.Select(Function(l) l.Replace(" ", vbTab)), IO.File.ReadAllLines(ses))
 

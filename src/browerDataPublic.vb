@@ -1,4 +1,4 @@
-Module brwoerDataPublic
+Module browerDataPublic
 
     ''' <summary>
     ''' Menu handler that starts browsing the current search. It refuses when the search has no
