@@ -168,12 +168,9 @@ Public Class EmailDataList
         picBox.Image = Fbmp
         lineRec = New Rectangle(0, -1, picBox.Width - 1, picBox.Height)
         Dim rows(rowLength - 1) As EmailRow
-        Dim x As Integer = 2
-        Dim y As Integer = 2
         For E = 0 To rows.Length - 1
             ' Each row's index becomes its tag, which fixes where drawData copies it.
             rows(E) = New EmailRow(E, rowHeight, IDwidth, addrWidth, urlWidth, spaceX, spaceY)
-            y = y + rowHeight
         Next
         Me.Erows = rows
         ' Paints the initial blank grid and clears any selection.

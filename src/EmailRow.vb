@@ -28,7 +28,7 @@ Public Class EmailRow
         ' With the default sizes, the ID text sits at x 7 and is 68 wide, the address at 7+70+5=82
         ' (180 wide), and the source at 82+180+5=267 (480 wide). Text starts at y 2 with height
         ' rowHeight-4, leaving 2 px above and below.
-        Dim x, y, w, h, W2 As Integer
+        Dim x, y, w, h As Integer
 
         x = spaceX
         y = 2
@@ -41,8 +41,8 @@ Public Class EmailRow
         urlRec = New RectangleF(x, y, urlWidth, h)
         ' This equals the picture box width computed in reSize (750 by default), so each row
         ' bitmap spans the full table.
-        W2 = IDwidth + addrWidth + urlWidth + spaceX * 4
-        bmp = New Bitmap(W2, rowHeight)
+        w = IDwidth + addrWidth + urlWidth + spaceX * 4
+        bmp = New Bitmap(w, rowHeight)
         draw = Graphics.FromImage(bmp)
     End Sub
     ''' <summary>

@@ -77,7 +77,6 @@ Public Class Statistic
         
             ReDim tempDatas(bufferByte.Length \ 2 - 1)
             j = 0
-            ReDim subBytes(1)
             For k As Integer = 0 To tempDatas.Length - 1
                 subBytes(0) = bufferByte(j)
                 j += 1
@@ -96,7 +95,7 @@ Public Class Statistic
     ''' points and the last 100 are left out, and under 1200 values give an empty array.
     ''' </summary>
     Public Function get24Points() As Integer()
-    Dim tempPoints(Datas.Length \ 1200 - 1) As Integer
+    Dim tempPoints(datas.Length \ 1200 - 1) As Integer
     Dim i, j, k As Integer
     For i = 0 To tempPoints.Length - 1
         For j = 0 To 1200 - 1

@@ -20,7 +20,7 @@ Public Class StatisticForm
     Public Sub loadPro(ByVal pro As Pro)
 		Me.pro = pro
 		files = pro.StatisticMan.getFiles
-		Dim names() As String = pro.statisticMan.getFileNames
+		Dim names() As String = pro.StatisticMan.getFileNames
 
 	If names.Length = 0 Then
 			Me.pro = Nothing

@@ -23,9 +23,9 @@ Public Class StatisticMan
     Array.Sort(files, Function(a, b) String.CompareOrdinal(a.Name, b.Name))
     
 	Dim tempNames(files.Length - 1) As string
-	Dim tempfileName,n1,n2,n3 As String
+	Dim tempFileName,n1,n2,n3 As String
 	For i As Integer = 0 To tempNames.Length - 1
-		tempfileName = files(i).Name
+		tempFileName = files(i).Name
 			' The first eight characters are read as year, month and day, and a leading zero is
 			' dropped: month 05 shows as 5, while 12 stays 12.
 			n1=Mid(tempFileName, 1,4)
@@ -136,8 +136,8 @@ Public Class StatisticMan
 				 if fs Is Nothing Then makeFs()
 				 ' Finds since the last tick, written as one 2-byte value that Statistic reads
 				 ' back as Int16.
-				 Dim newDataLength As Integer = pro.DataLength - oldDataLength 			 
-				 oldDataLength = pro.DataLength
+				 Dim newDataLength As Integer = pro.dataLength - oldDataLength 			 
+				 oldDataLength = pro.dataLength
 				 Call addPoint(newDataLength)
 				 RaiseEvent SpointsChange(Me,newDataLength)
 		End Select

@@ -1,7 +1,7 @@
 Module StatisticPublic
 	Public Sub dayStatisticMI_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 		' With no finds yet there is nothing to show.
-		If myPro.datalength = 0 Then
+		If myPro.dataLength = 0 Then
 			MsgBox("还没有任何搜索") 
 			Exit Sub
 		End if
@@ -15,7 +15,7 @@ Module StatisticPublic
     End Sub
 
     Public Sub allStatisticMI_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-		If myPro.datalength = 0 Then
+		If myPro.dataLength = 0 Then
 			MsgBox("还没有任何搜索") 
 			Exit Sub
 		End if
@@ -27,9 +27,9 @@ Module StatisticPublic
         If userTime < 3600 Then
             Dim timestring As String = IntToTimeString(userTime, False)
             Dim num As Integer = allStatistic.getEmailLength
-            ' Chr(&HD) splits the message into lines for the time used and the number of addresses
+            ' vbCr splits the message into lines for the time used and the number of addresses
             ' found.
-            Dim tempstr As String = "由于全部搜索用时小于1小时，无法进行统计。" & Chr(&HD) & "用时：" & timestring & Chr(&HD) & "搜索邮箱数：" & Trim(Str(num))
+            Dim tempstr As String = "由于全部搜索用时小于1小时，无法进行统计。" & vbCr & "用时：" & timestring & vbCr & "搜索邮箱数：" & Trim(Str(num))
             MsgBox(tempstr)
             Exit Sub
         End If
@@ -38,12 +38,12 @@ Module StatisticPublic
     End Sub
 
 	Public Sub myStatisticForm_statisticSelectChange(ByVal sender As StatisticForm, ByVal s As Statistic)		
-		Dim userTime As Integer = s.getUsertime
+		Dim userTime As Integer = s.getUserTime
 		' The same one-hour rule as the overall view, applied to the chosen day.
 		If userTime < 3600 Then
 			Dim timestring As String = IntToTimeString(userTime, False)
 			Dim num As Integer = s.getEmailLength
-			Dim tempstr As String = "由于该日搜索用时小于1小时，无法进行统计。" & Chr(&HD) & "用时：" & timestring & Chr(&HD) & "搜索邮箱数：" & Trim(Str(num))
+			Dim tempstr As String = "由于该日搜索用时小于1小时，无法进行统计。" & vbCr & "用时：" & timestring & vbCr & "搜索邮箱数：" & Trim(Str(num))
 			MsgBox(tempstr)
 			Exit Sub
 		End If

@@ -7,7 +7,7 @@ Public Class VlabBar
     Private Bdraw As Graphics
     Private Bbmp As Bitmap
     Private width As Integer = 45
-    Private topAndBottomSpace = 18
+    Private topAndBottomSpace As Integer = 18
     Private BDrec As Rectangle
     Private BDSB As New SolidBrush(Color.FromName("Control"))
     Private textSB As New SolidBrush(Color.FromArgb(104, 99, 124))
@@ -61,8 +61,7 @@ Public Class VlabBar
             ' margin. With oldPL=3 and H=400, 1200 is at 18, 800 at 151, 400 at 284 and 0 at 418,
             ' before offset is added.
             Y1 = i * daySB.H \ gridHL + topAndBottomSpace + offset
-            Dim rf As RectangleF = New RectangleF(x, Y1, width, topAndBottomSpace)
-            Dim r As RectangleF = rf
+            Dim r As New RectangleF(x, Y1, width, topAndBottomSpace)
             Bdraw.DrawString(strY, myFont14, textSB, r, f)
         Next
         f.Dispose()

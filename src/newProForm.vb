@@ -30,8 +30,7 @@ Partial Public Class newProForm
         End Get
         Set(ByVal Value As String)
             savePathTmp = Value
-            Dim tmp As String = "路径：" + Value
-            Me.pathLab.Text = tmp
+            Me.pathLab.Text = "路径：" + Value
         End Set
     End Property
 
@@ -48,8 +47,7 @@ Partial Public Class newProForm
         End Get
         Set(ByVal Value() As Byte)
             areaGrpIndexsTmp = Value
-            Dim tmp As String = "地区：" + Trim(Str(Value.Length)) + ("个")
-            areaLab.Text = tmp
+            areaLab.Text = "地区：" + Trim(Str(Value.Length)) + "个"
             If Not EMcomIndexsTmp Is Nothing Then
                 searchLengthLab.Text = "深度：" + Trim(Str(getSearchLength()))
             End If
@@ -64,8 +62,7 @@ Partial Public Class newProForm
         End Get
         Set(ByVal Value() As Byte)
             EMcomIndexsTmp = Value
-            Dim tmp As String = "邮件服务域：" + Trim(Str(Value.Length)) + ("个")
-            EMcomLab.Text = tmp
+            EMcomLab.Text = "邮件服务域：" + Trim(Str(Value.Length)) + "个"
 
             If Not areaGrpIndexsTmp Is Nothing Then
                 searchLengthLab.Text = "深度：" + Trim(Str(getSearchLength()))
@@ -89,10 +86,7 @@ Partial Public Class newProForm
 
     Sub setSearchLength(ByVal sl As Long)
 
-        Dim tmp As String = "深度："
-
-        tmp = tmp + Trim(Str(sl))
-        searchLengthLab.Text = tmp
+        searchLengthLab.Text = "深度：" + Trim(Str(sl))
       
     End Sub
     ''' <summary>

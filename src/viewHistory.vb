@@ -60,7 +60,6 @@ Public Class viewHistory
         Dim res() As Byte
         Dim content As String
         Dim strs() As String
-        Dim emailCountByte(2) As Byte
         ' The file is a series of groups, each a 3-byte length followed by that many bytes. The
         ' first group is the header, split on "_" into start index and date.
         Dim r As New IO.FileStream(file, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
@@ -75,7 +74,6 @@ Public Class viewHistory
     End Sub
     Sub loadData_T()
         RaiseEvent msgChange(Me, "正在打开历史数据【" & Trim(Str(startIndex)) & "】...按esc取消", 0)
-        Dim emailCountByte(2) As Byte
         Dim r As New IO.FileStream(file, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
         Dim fileLength As Long = r.Length
         Dim haveReadAll As Long
